@@ -1,0 +1,616 @@
+Imports System.Net
+Imports System.Text
+Imports System.IO
+Imports System.Xml
+Imports System.Text.RegularExpressions
+Public Class frmMain
+
+    '--------------使用按钮
+    Private Sub btnLogin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLogin.Click
+
+        btnLogin.Enabled = False
+        Dim regn As New System.Threading.Thread(New System.Threading.ThreadStart(AddressOf updateRecordList))
+        regn.IsBackground = True
+        regn.Start()
+
+    End Sub
+
+    Private Sub statrun()
+
+        Dim regn As New System.Threading.Thread(New System.Threading.ThreadStart(AddressOf doUpdate))
+        regn.IsBackground = True
+        regn.Start()
+
+    End Sub
+
+    Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
+        If txtAddDomain.Text = "" Then
+            MsgBox("域名不能为空")
+            Exit Sub
+        End If
+
+        Dim strData, strDataId, strCmd, strCmdId, strDoAdd, strDoAddId, strConfirm, strConfirmId As String
+        Dim ErrorMessage, ErrorCode, ErrorMessageId, ErrorCodeId As String
+
+        strData = "login_email=" & txtUserName.Text & "&login_password=" & txtPassword.Text & "&format=xml&domain=" & txtAddDomain.Text
+        strCmd = "Domain.Create"
+        Try
+            SendCommand(strData, strCmd)
+        Catch ex As Exception
+            MsgBox("操作失败，请检查网络设置后重试。")
+            Exit Sub
+        End Try
+        ErrorCode = checkCode().Split("|").GetValue(0).ToString
+        ErrorMessage = checkCode().Split("|").GetValue(1).ToString
+
+        If ErrorCode = 1 Then
+
+            Dim domainid As String = ""
+            Dim doc As New XmlDocument()
+            doc.Load(Application.StartupPath & "\" & "temp.xml")
+
+            Dim xx As XmlNode = doc.SelectSingleNode("/dnspod/domain/id")
+            domainid = xx.InnerText
+
+            strDataId = "login_email=" & txtUserName.Text & "&login_password=" & txtPassword.Text & "&format=xml&domain_id=" & domainid & "&sub_domain=*&record_type=1&record_line=1&mx=10&ttl=3600&value=" & getIP()
+            strCmdId = "Record.Create"
+            Try
+                SendCommand(strDataId, strCmdId)
+            Catch ex As Exception
+                MsgBox("操作失败，请检查网络设置后重试。")
+                Exit Sub
+            End Try
+
+            strDataId = "login_email=" & txtUserName.Text & "&login_password=" & txtPassword.Text & "&format=xml&domain_id=" & domainid & "&sub_domain=@&record_type=1&record_line=1&mx=10&ttl=3600&value=" & getIP()
+            strCmdId = "Record.Create"
+            Try
+                SendCommand(strDataId, strCmdId)
+            Catch ex As Exception
+                MsgBox("操作失败，请检查网络设置后重试。")
+                Exit Sub
+            End Try
+
+
+        End If
+        MsgBox(ErrorMessage)
+
+        strDoAdd = "login_email=" & txtUserName.Text & "&login_password=" & txtPassword.Text & "&format=xml"
+        strConfirm = "Domain.List"
+        Try
+            SendCommand(strDoAdd, strConfirm)
+        Catch ex As Exception
+            MsgBox("操作失败，请检查网络设置后重试。")
+            Exit Sub
+        End Try
+        ErrorCodeId = checkCode().Split("|").GetValue(0).ToString
+        ErrorMessageId = checkCode().Split("|").GetValue(1).ToString
+
+        If ErrorCodeId = 1 Then
+
+            ListBox1.Items.Clear()
+            getDomainList()
+        Else
+            MsgBox(ErrorMessageId)
+        End If
+    End Sub
+
+    Private Sub btnDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDel.Click
+        Dim strData, strCmd, strDo As String
+        Dim strDelDom As String = ListBox1.SelectedItem.ToString
+        Dim ErrorMessage, ErrorCode As String
+
+        strData = "login_email=" & txtUserName.Text & "&login_password=" & txtPassword.Text & "&format=xml&domain_id=" & searchId(strDelDom)
+        strCmd = "Domain.Remove"
+        Try
+            SendCommand(strData, strCmd)
+        Catch ex As Exception
+            MsgBox("操作失败，请检查网络设置后重试。")
+            Exit Sub
+        End Try
+
+        ErrorCode = checkCode().Split("|").GetValue(0)
+        ErrorMessage = checkCode().Split("|").GetValue(1)
+
+        If ErrorCode = "1" Then
+
+            Dim strDoList, strConfirm As String
+
+            strDoList = "login_email=" & txtUserName.Text & "&login_password=" & txtPassword.Text & "&format=xml"
+            strConfirm = "Domain.List"
+            Try
+                SendCommand(strDoList, strConfirm)
+            Catch ex As Exception
+                MsgBox("操作失败，请检查网络设置后重试。")
+                Exit Sub
+            End Try
+            Dim ErrorCode1, ErrorMessage1 As String
+            ErrorCode1 = checkCode().Split("|").GetValue(0).ToString
+            ErrorMessage1 = checkCode().Split("|").GetValue(1).ToString
+            If ErrorCode1 = 1 Then
+
+                ListBox1.Items.Clear()
+                getDomainList()
+            Else
+                MsgBox(ErrorMessage1)
+            End If
+            MsgBox(ErrorMessage)
+        End If
+        btnDel.Enabled = False
+
+
+    End Sub
+
+    Private Sub btnExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExit.Click
+        If MsgBox("程序退出后将无法自动更新域名信息，你确定要退出吗？", vbYesNo) = vbYes Then
+
+            '保存设置
+            SaveConfig()
+            '退出
+            Me.Close()
+        End If
+
+    End Sub
+    Private Sub linkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles linkLabel2.LinkClicked
+        System.Diagnostics.Process.Start("http://www.portal.example")
+
+    End Sub
+
+    Private Sub LinkLabel1_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
+        System.Diagnostics.Process.Start("http://www.dnspod.com")
+
+    End Sub
+
+    Private Sub btnOnlineManager_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOnlineManager.Click
+        System.Diagnostics.Process.Start("http://www.dnspod.com/Login/")
+    End Sub
+
+    Private Sub btnReg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReg.Click
+        System.Diagnostics.Process.Start("http://www.dnspod.com/SignUp/")
+    End Sub
+
+    Private Sub Label3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label3.Click
+        System.Diagnostics.Process.Start("http://www.portal.example/link/addlink.asp")
+    End Sub
+
+
+    '--------------窗体加载
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        btnDel.Enabled = False
+        btnAdd.Enabled = False
+        btnManger.Enabled = False
+        ListBox1.Enabled = False
+        LoadConfig()
+        start_getGg()
+        statrun()
+    End Sub
+    '--------------其他事件
+    Private Sub ListBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBox1.SelectedIndexChanged, ListBox1.Click
+        If ListBox1.SelectedItem IsNot Nothing Then
+            btnDel.Enabled = True
+            btnManger.Enabled = True
+
+        Else
+            btnDel.Enabled = False
+            btnManger.Enabled = False
+        End If
+    End Sub
+
+    Dim strConfigArr() As String = Nothing
+    Private Sub LoadConfig()
+        '读取设置
+        If System.IO.File.Exists("config.txt") = True Then
+            strConfigArr = System.IO.File.ReadAllText("config.txt").Split("|")
+            txtUserName.Text = strConfigArr(0)
+            txtPassword.Text = strConfigArr(1)
+            chkRemberPassword.Checked = strConfigArr(3)
+        End If
+
+    End Sub
+
+    Private Sub SaveConfig()
+
+        Dim StrSaveData As String = ""
+        Dim pwd = ""
+        If chkRemberPassword.Checked = True Then
+            pwd = txtPassword.Text
+        Else
+            pwd = ""
+        End If
+        StrSaveData = txtUserName.Text & "|" & pwd & "|" & lblLastIP.Text & "|" & chkRemberPassword.Checked.ToString
+        System.IO.File.WriteAllText("config.txt", StrSaveData)
+
+
+    End Sub
+
+    Private Function htmlGetter(ByVal url As String, ByVal post As String, ByVal codename As String, ByVal isPost As Boolean, ByVal Referer As String) As String
+        Dim b As String
+        Dim encoding As Encoding = Encoding.GetEncoding(codename)
+        Dim myHttpWebRequest As HttpWebRequest
+        myHttpWebRequest = DirectCast(WebRequest.Create(url), HttpWebRequest)
+        myHttpWebRequest.ServicePoint.Expect100Continue = False
+        Dim bys As Byte() = encoding.GetBytes(post)
+        If isPost Then
+            myHttpWebRequest.Method = "POST"
+        End If
+
+        myHttpWebRequest.ContentType = "application/x-www-form-urlencoded"
+        myHttpWebRequest.ContentLength = bys.Length
+        myHttpWebRequest.UserAgent = "Mozilla/4.0 (compatible; MSIE 7.0; Windows NT 5.2; .NET CLR 1.1.4322; .NET CLR 2.0.50727)"
+        If Referer <> Nothing Then
+            myHttpWebRequest.Referer = Referer
+        End If
+        If isPost Then
+            Dim stream = myHttpWebRequest.GetRequestStream()
+            stream.Write(bys, 0, bys.Length)
+        End If
+
+        Try
+            Dim hr As HttpWebResponse = DirectCast(myHttpWebRequest.GetResponse(), HttpWebResponse)
+            Dim sr As New IO.StreamReader(hr.GetResponseStream, encoding)
+            Dim s = sr.ReadToEnd
+            b = s
+        Catch e As WebException
+            b = "您的IP地址是：[0.0.0.0]"
+        End Try
+
+        Return b
+    End Function
+
+    Private Function getIP() As String
+        Dim ipurl As String = ""
+        ipurl = htmlGetter("http://www.portal.example/yourip.asp", "", "gb2312", False, "")
+
+        ipurl = Regex.Match(ipurl, "您的IP地址是：\[(?<ip>.*)\]").Groups(1).Value
+        If ipurl = "" Then
+            ipurl = "0.0.0.0"
+        End If
+        Return ipurl
+    End Function
+
+
+    Public Sub SendCommand(ByVal strData As String, ByVal strCmd As String)
+
+        Dim client As WebClient = New WebClient()
+        client.Headers.Add("Content-Type", "application/x-www-form-urlencoded")
+
+        Dim port() As Byte
+        port = System.Text.Encoding.ASCII.GetBytes(strData)
+
+        Dim res() As Byte
+        res = client.UploadData("https://www.dnspod.com/API/" & strCmd, "POST", port)
+
+        Dim resstr As String
+        resstr = System.Text.Encoding.UTF8.GetString(res)
+
+        Dim pagestr() As String
+        pagestr = resstr.Split(Chr(13 + 0))
+        IO.File.WriteAllLines("temp.xml", pagestr)
+    End Sub
+
+    Public Function checkCode() As String
+
+        Dim ErrorCode As String = ""
+        Dim ErrorMessage As String = ""
+        Dim doc As New XmlDocument()
+        doc.Load("temp.xml")
+        Dim nodelist As XmlNodeList = doc.SelectSingleNode("/dnspod/status").ChildNodes
+        For Each node As XmlNode In nodelist
+            Dim e As XmlElement = CType(node, XmlElement)
+            If e.Name = "code" Then
+                ErrorCode = e.InnerText
+
+
+            End If
+
+            If e.Name = "message" Then
+                ErrorMessage = e.InnerText
+            End If
+        Next
+
+        Return ErrorCode & "|" & ErrorMessage
+
+    End Function
+
+    Private Sub getDomainList()
+
+        Dim deDomainList, strData, strCmd As String
+        strData = "login_email=" & txtUserName.Text & "&login_password=" & txtPassword.Text & "&format=xml"
+        strCmd = "Domain.List"
+        Try
+            SendCommand(strData, strCmd)
+        Catch ex As Exception
+            lblCurState.Text = "尚未登录，请检查网络设置后重试。"
+            ListBox1.Items.Clear()
+            Exit Sub
+        End Try
+
+        Dim ErrorCode As String = checkCode().Split("|").GetValue(0)
+
+        If ErrorCode = "1" Then
+
+            ListBox1.Items.Clear()
+            strDomainId = ""
+            Dim doc As New XmlDocument()
+            doc.Load("temp.xml")
+            Dim xx As XmlNodeList = doc.SelectSingleNode("/dnspod/domains").ChildNodes
+            For Each node As XmlNode In xx
+                Dim e As XmlElement = CType(node, XmlElement)
+                Dim childnode As XmlNodeList = e.ChildNodes
+                For Each Cnodes As XmlNode In childnode
+
+                    Dim ce As XmlElement = CType(Cnodes, XmlElement)
+                    If ce.Name = "id" Then
+
+                        strDomainId = strDomainId & ce.InnerText & "|"
+                    End If
+
+                    If ce.Name = "name" Then
+                        ListBox1.Items.Add(ce.InnerText)
+                    End If
+
+                Next
+            Next
+        End If
+    End Sub
+
+    Dim strDomainId As String = ""
+    Dim strRecord As String = ""
+    Dim i As Integer = 0
+    Private Sub updateRecordList()
+        Dim prs As String = ""
+        lblCurState.Text = "正在登录服务器。。。"
+        getDomainList()
+        Dim ErrorCode As String = checkCode().Split("|").GetValue(0).ToString
+        Dim ErrorMessage As String = checkCode().Split("|").GetValue(1).ToString
+
+        If ErrorCode = "1" Then
+
+            Dim strData, strCmd As String
+            strData = "login_email=" & txtUserName.Text & "&login_password=" & txtPassword.Text & "&format=xml"
+
+
+            strRecord = ""
+            Dim aDomainId As String() = strDomainId.Split("|")
+
+            Dim myIP As String = getIP()
+
+            Dim hasA As Boolean = False
+            For Each str As String In aDomainId
+                If str = "" Then
+                    Exit For
+                End If
+                'List记录列表纪录
+                Dim ErrorRecordCode, ErrorRecordMessage, strListCmd, strListData As String
+                strListCmd = "Record.List"
+                strListData = strData & "&domain_id=" & str
+                Try
+                    SendCommand(strListData, strListCmd)
+                Catch ex As Exception
+                    Exit Sub
+                End Try
+
+                ErrorRecordCode = checkCode().Split("|").GetValue(0).ToString
+                ErrorRecordMessage = checkCode().Split("|").GetValue(1).ToString
+                If ErrorRecordCode = "1" Then
+
+                    hasA = False
+
+                    Dim doc As New XmlDocument()
+                    doc.Load("temp.xml")
+                    Dim xx As XmlNodeList = doc.SelectSingleNode("/dnspod/records").ChildNodes
+                    For Each node As XmlNode In xx
+                        Dim e As XmlElement = CType(node, XmlElement)
+                        Dim childnode As XmlNodeList = e.ChildNodes
+
+                        Dim pr As String = ""
+                        For Each Cnodes As XmlNode In childnode
+
+                            Dim ce As XmlElement = CType(Cnodes, XmlElement)
+                            If ce.Name = "id" Then
+                                strRecord = "&domain_id=" & str & "&record_id=" & ce.InnerText
+                            End If
+
+                            If ce.Name = "name" Then
+                                strRecord = strRecord & "&sub_domain=" & ce.InnerText
+                            End If
+                            If ce.Name = "type" Then
+                                strRecord = strRecord & "&record_type=" & ce.InnerText
+                                If ce.InnerText = "1" Or ce.InnerText = "3" Then
+                                    hasA = True
+                                    prs = ""
+                                    If ce.InnerText = "3" Then
+                                        prs = "."
+                                    End If
+
+                                Else
+                                    hasA = False
+                                End If
+
+                            End If
+                            If ce.Name = "line" Then
+                                strRecord = strRecord & "&record_line=" & ce.InnerText
+                            End If
+                            If ce.Name = "mx" Then
+                                strRecord = strRecord & "&mx=" & ce.InnerText
+                            End If
+                            If ce.Name = "ttl" Then
+                                strRecord = strRecord & "&ttl=" & ce.InnerText
+                            End If
+                            If ce.Name = "value" Then
+                                strRecord = strRecord & "&value=" & myIP & prs
+                            End If
+
+                        Next
+
+                        If hasA = True Then
+                            Try
+                                SendCommand(strData & strRecord, "Record.Modify")
+                            Catch exwww As Exception
+                                lblCurState.Text = "尚未登录"
+                                Exit Sub
+                            End Try
+                        End If
+
+                    Next
+
+                End If
+            Next
+            lblCurState.Text = "域名信息更新成功"
+
+            ListBox1.Enabled = True
+
+        Else
+            lblCurState.Text = "尚未登录"
+            ListBox1.Items.Clear()
+        End If
+        btnLogin.Enabled = True
+
+    End Sub
+
+    Public Function searchId(ByVal strName As String) As String
+
+        Dim strListCmd, strListdata As String
+        strListdata = "login_email=" & txtUserName.Text & "&login_password=" & txtPassword.Text & "&format=xml"
+        strListCmd = "Domain.List"
+        Dim ErrorCode, ErrorMessage As String
+        Try
+            SendCommand(strListdata, strListCmd)
+        Catch ex As Exception
+            MsgBox("操作失败，请检查网络设置后重试。")
+            Return 0
+        End Try
+        ErrorCode = checkCode().Split("|").GetValue(0).ToString
+        ErrorMessage = checkCode().Split("|").GetValue(1).ToString
+        If ErrorCode = "1" Then
+
+            Dim doc As New XmlDocument()
+            doc.Load("temp.xml")
+            Dim xx As XmlNode = doc.DocumentElement
+            Dim xpathEx As String = "descendant::domain[name='" & strName & "']"
+            Dim xRoot As XmlNode = xx.SelectSingleNode(xpathEx)
+            Dim s_id As String = xRoot.FirstChild.InnerText
+
+            Return s_id
+
+        Else
+            MsgBox(ErrorMessage)
+            Return 0
+        End If
+    End Function
+
+    Private Sub doUpdate()
+        Do
+            Dim find As String = getIP()
+            If find <> "0.0.0.0" Then
+                If lblLastIP.Text <> find And txtUserName.Text <> "" And txtPassword.Text <> "" Then
+                    lblLastIP.Text = find
+                    btnLogin.Enabled = False
+                    updateRecordList()
+                End If
+            Else
+                lblCurState.Text = "尚未登录，请检查网络设置后重试。"
+                lblLastIP.Text = find
+                ListBox1.Items.Clear()
+            End If
+            Dim au As TimeSpan = New TimeSpan(0, 0, 60)
+            System.Threading.Thread.Sleep(au)
+        Loop
+    End Sub
+
+    Private Sub txtAddDomain_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtAddDomain.TextChanged
+        If txtAddDomain.Text = "" Then
+            btnAdd.Enabled = False
+        Else
+            btnAdd.Enabled = True
+        End If
+    End Sub
+
+    Private Sub getGg()
+        Dim au As TimeSpan = New TimeSpan(0, 30, 0)
+        Do
+            WebBrowser1.Url = New System.Uri("http://www.portal.example/ddns/")
+            WebBrowser1.Update()
+            System.Threading.Thread.Sleep(au)
+        Loop
+    End Sub
+
+    Private Sub start_getGg()
+        Dim regn As New System.Threading.Thread(New System.Threading.ThreadStart(AddressOf getGg))
+        regn.IsBackground = True
+        regn.Start()
+
+    End Sub
+
+    Private Sub WebBrowser1_DocumentCompleted(ByVal sender As System.Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser1.DocumentCompleted
+        Dim code As String = WebBrowser1.DocumentText
+        code = Regex.Match(code, "<(\S?title)[^>]*>.*?</\1>").Groups(0).ToString
+        If code = "<title>公告</title>" Then
+            WebBrowser1.Visible = True
+        Else
+            WebBrowser1.Visible = False
+        End If
+
+    End Sub
+
+    Private Sub btnHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHelp.Click
+        frmHelp.Show()
+    End Sub
+
+    Private Sub NotifyIcon1_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles NotifyIcon1.MouseDoubleClick
+        隐藏ToolStripMenuItem_Click(sender, e)
+    End Sub
+
+    Private Sub 退出ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 退出ToolStripMenuItem.Click
+        btnExit_Click(sender, e)
+    End Sub
+
+    Private Sub 关于ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 关于ToolStripMenuItem.Click
+        btnHelp_Click(sender, e)
+    End Sub
+
+    Private Sub 隐藏ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 隐藏ToolStripMenuItem.Click
+
+        If 隐藏ToolStripMenuItem.Text = "隐藏" Then
+            Me.Hide()
+            隐藏ToolStripMenuItem.Text = "显示"
+        Else
+
+            Me.Show()
+            Me.WindowState = FormWindowState.Normal
+
+            隐藏ToolStripMenuItem.Text = "隐藏"
+        End If
+    End Sub
+
+    Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
+        Select Case m.Msg
+            Case &H112
+                If m.WParam.ToInt32() = &HF060 Then
+                    Me.Hide()
+                    隐藏ToolStripMenuItem.Text = "显示"
+                    Exit Sub
+                End If
+        End Select
+        MyBase.WndProc(m)
+    End Sub
+
+    Private Sub btnManger_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnManger.Click
+        Dim showMemuForm As New frmManger
+        showMemuForm.ShowDialog()
+
+    End Sub
+
+
+    Private Sub SaveLog(ByRef strDo As String)
+        Try
+
+            Dim fs As New FileStream(Application.StartupPath & "\" & "Log.txt", FileMode.Append, FileAccess.Write)
+            Dim strWrite As String = Now.ToString & strDo & vbCrLf
+            Dim DataToWrite As Byte() = System.Text.Encoding.Default.GetBytes(strWrite.ToCharArray())
+            fs.Write(DataToWrite, 0, DataToWrite.Length)
+            fs.Flush()
+            fs.Close()
+        Catch ex As Exception
+        End Try
+    End Sub
+End Class
