@@ -248,6 +248,7 @@ Public Class frmMain
             Dim hr As HttpWebResponse = DirectCast(myHttpWebRequest.GetResponse(), HttpWebResponse)
             Dim sr As New IO.StreamReader(hr.GetResponseStream, encoding)
             Dim s = sr.ReadToEnd
+            hr.Close()
             b = s
         Catch e As WebException
             b = "您的IP地址是：[0.0.0.0]"
@@ -258,7 +259,7 @@ Public Class frmMain
 
     Private Function getIP() As String
         Dim ipurl As String = ""
-        ipurl = htmlGetter("http://www.portal.example/yourip.asp", "", "gb2312", False, "")
+        ipurl = htmlGetter(ConfigurationManager.AppSettings("PortalUrl") & "yourip.asp", "", "gb2312", False, "")
 
         ipurl = Regex.Match(ipurl, "您的IP地址是：\[(?<ip>.*)\]").Groups(1).Value
         If ipurl = "" Then
@@ -277,7 +278,7 @@ Public Class frmMain
         port = System.Text.Encoding.ASCII.GetBytes(strData)
 
         Dim res() As Byte
-        res = client.UploadData("https://www.dnspod.com/API/" & strCmd, "POST", port)
+        res = client.UploadData(ConfigurationManager.AppSettings("APIUrl") & strCmd, "POST", port)
 
         Dim resstr As String
         resstr = System.Text.Encoding.UTF8.GetString(res)
@@ -528,7 +529,7 @@ Public Class frmMain
     Private Sub getGg()
         Dim au As TimeSpan = New TimeSpan(0, 30, 0)
         Do
-            WebBrowser1.Url = New System.Uri("http://www.portal.example/ddns/")
+            WebBrowser1.Url = New System.Uri(ConfigurationManager.AppSettings("PortalUrl") & "ddns/")
             WebBrowser1.Update()
             System.Threading.Thread.Sleep(au)
         Loop

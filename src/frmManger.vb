@@ -195,7 +195,7 @@ Public Class frmManger
                             Case "3"
                                 xe1.InnerText = "MX"
                             Case "4"
-                                xe1.InnerText = "URL Redirect"
+                                xe1.InnerText = "URL"
                             Case "5"
                                 xe1.InnerText = "NS"
                             Case "6"
