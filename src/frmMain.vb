@@ -136,6 +136,7 @@ Public Class frmMain
             MsgBox(ErrorMessage)
         End If
         btnDel.Enabled = False
+        btnManger.Enabled = False
 
 
     End Sub
