@@ -147,17 +147,29 @@ Public Class Harness
         Return Api("Domain.Create", "&domain=" & name).SelectSingleNode("/dnspod/domain/id").InnerText
     End Function
 
-    Public Shared Sub AddRecord(ByVal domainId As String, ByVal name As String, ByVal type As Integer, ByVal value As String, Optional ByVal mx As Integer = 0)
-        Api("Record.Create", "&domain_id=" & domainId & "&sub_domain=" & name & "&record_type=" & type & "&record_line=1&ttl=600&mx=" & mx & "&value=" & value)
+    Public Shared Sub AddRecord(ByVal domainId As String, ByVal name As String, ByVal type As Integer, ByVal value As String, Optional ByVal mx As Integer = 0, Optional ByVal line As Integer = 1)
+        Api("Record.Create", "&domain_id=" & domainId & "&sub_domain=" & name & "&record_type=" & type & "&record_line=" & line & "&ttl=600&mx=" & mx & "&value=" & value)
     End Sub
+
+    Public Shared Function IdOf(ByVal domain As String) As String
+        Dim id As XmlNode = Api("Domain.List").SelectSingleNode("/dnspod/domains/domain[name='" & domain & "']/id")
+        Return If(id Is Nothing, Nothing, id.InnerText)
+    End Function
 
     ' The domain's records as the stand-in holds them, by sub-domain name.
     Public Shared Function Records(ByVal domainId As String) As Dictionary(Of String, XmlNode)
         Return Api("Record.List", "&domain_id=" & domainId).SelectNodes("/dnspod/records/record").Cast(Of XmlNode)().ToDictionary(Function(r) r("name").InnerText)
     End Function
 
-    Public Shared Function Domains() As List(Of String)
-        Return Api("Domain.List").SelectNodes("/dnspod/domains/domain/name").Cast(Of XmlNode)().Select(Function(n) n.InnerText).ToList()
-    End Function
+    ' Raises a control's event as the user's mouse or keyboard would, through its On... method.
+    Public Shared Sub Raise(ByVal target As Object, ByVal method As String, ByVal args As EventArgs)
+        target.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, New Object() {args})
+    End Sub
+
+    ' A click on the record dialog's row for a sub-domain.
+    Public Shared Sub ClickRow(ByVal dialog As frmManger, ByVal name As String)
+        dialog.dgvList.CurrentCell = dialog.dgvList.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells("name").Value) = name).Cells("name")
+        Raise(dialog.dgvList, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+    End Sub
 
 End Class
