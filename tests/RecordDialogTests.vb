@@ -77,8 +77,9 @@ Public Class RecordDialogTests
                 Assert.Equal({"记录修改成功"}, Harness.Messages)
                 Assert.Equal("changed", Row(dialog, "txt").Cells("value").Value)
             End Sub)
-        Assert.Equal("changed", Harness.Records(id)("txt")("value").InnerText)
-        Assert.Equal("6", Harness.Records(id)("txt")("type").InnerText)
+        Dim modified = Harness.Records(id)("txt")
+        Assert.Equal("changed", modified("value").InnerText)
+        Assert.Equal("6", modified("type").InnerText)
     End Sub
 
     <Fact>
@@ -90,8 +91,9 @@ Public Class RecordDialogTests
                 Assert.Equal({"记录删除成功"}, Harness.Messages)
                 Assert.Null(Row(dialog, "v6"))
             End Sub)
-        Assert.False(Harness.Records(id).ContainsKey("v6"))
-        Assert.Equal(6, Harness.Records(id).Count)
+        Dim records = Harness.Records(id)
+        Assert.False(records.ContainsKey("v6"))
+        Assert.Equal(6, records.Count)
     End Sub
 
     <Fact>
@@ -152,8 +154,9 @@ Public Class RecordDialogTests
                 dialog.txtValue.Text = "http://elsewhere.example/"
                 dialog.btnModify.PerformClick()
             End Sub)
-        Assert.Equal("4", Harness.Records(id)("go")("type").InnerText)
-        Assert.Equal("http://elsewhere.example/", Harness.Records(id)("go")("value").InnerText)
+        Dim url = Harness.Records(id)("go")
+        Assert.Equal("4", url("type").InnerText)
+        Assert.Equal("http://elsewhere.example/", url("value").InnerText)
     End Sub
 
 End Class
