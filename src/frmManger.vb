@@ -244,7 +244,7 @@ Public Class frmManger
             If cmbRecord_Type.Text = "CNAME" Or cmbRecord_Type.Text = "MX" Then
                 ' The adjusted value is written back into txtValue, so the box shows exactly what
                 ' is sent.
-                txtValue.Text = txtValue.Text + "."
+                txtValue.Text = txtValue.Text.TrimEnd(".") + "."
             Else
                 txtValue.Text = txtValue.Text.TrimEnd(".")
             End If
@@ -326,7 +326,7 @@ Public Class frmManger
         Else
             ' 解析记录值
             If cmbRecord_Type.Text = "CNAME" Or cmbRecord_Type.Text = "MX" Then
-                txtValue.Text = txtValue.Text + "."
+                txtValue.Text = txtValue.Text.TrimEnd(".") + "."
             Else
                 txtValue.Text = txtValue.Text.TrimEnd(".")
             End If

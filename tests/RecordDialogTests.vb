@@ -159,4 +159,18 @@ Public Class RecordDialogTests
         Assert.Equal("http://elsewhere.example/", url("value").InnerText)
     End Sub
 
+    <Fact>
+    Public Sub CNAMEModifiedWithItsValueKeepsOneTrailingDot()
+        Dim id As String = Open("dot.example",
+            Sub(dialog)
+                Harness.ClickRow(dialog, "alias")
+                Assert.Equal("target.example.", dialog.txtValue.Text)
+                dialog.txtTTL.Text = "6000"
+                dialog.btnModify.PerformClick()
+                Assert.Equal({"记录修改成功"}, Harness.Messages)
+            End Sub)
+        Dim cname = Harness.Records(id)("alias")
+        Assert.Equal({"target.example.", "6000"}, {cname("value").InnerText, cname("ttl").InnerText})
+    End Sub
+
 End Class
