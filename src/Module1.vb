@@ -26,6 +26,7 @@ Module Module1
         If isPost Then
             Dim reqStream As Stream = request.GetRequestStream()
             reqStream.Write(bs, 0, bs.Length)
+            reqStream.Close()
         End If
         Dim content As String
         Try
@@ -33,6 +34,7 @@ Module Module1
             response = request.GetResponse
             Dim sr As StreamReader = New StreamReader(response.GetResponseStream, Encoding)
             content = sr.ReadToEnd
+            response.Close()
         Catch ex As WebException
             ' On failure this returns text shaped like the lookup page, so getIP's pattern still
             ' matches and yields 0.0.0.0.
@@ -76,7 +78,7 @@ Module Module1
         Dim dtDomain As New DataTable
 
         '拼接POST数据
-        Dim strData As String = "login_email=" & strLogin_email & "&login_password=" & strPassword & "&format=xml"
+        Dim strData As String = "login_email=" & Uri.EscapeDataString(strLogin_email) & "&login_password=" & Uri.EscapeDataString(strPassword) & "&format=xml"
 
         'POST数据目标URL
         Dim strCmd As String = "Domain.List"
@@ -99,7 +101,7 @@ Module Module1
         Dim dtRecord As New DataTable
 
         '拼接POST数据
-        Dim strData As String = "login_email=" & strLogin_email & "&login_password=" & strPassword & "&format=xml&domain_id=" & strDomain_id
+        Dim strData As String = "login_email=" & Uri.EscapeDataString(strLogin_email) & "&login_password=" & Uri.EscapeDataString(strPassword) & "&format=xml&domain_id=" & strDomain_id
 
         'POST数据目标URL
         Dim strCmd As String = "Record.List"
@@ -114,6 +116,8 @@ Module Module1
         Dim ds As New DataSet
         ds.ReadXml(strPath)
         dtRecord = ds.Tables("record")
+        ' A domain without records, or an error reply, has no record elements: an empty table.
+        If dtRecord Is Nothing Then Return New DataTable
         '添加状态列
         dtRecord.Columns.Add("status", GetType(Boolean))
         For i As Integer = 0 To dtRecord.Rows.Count - 1

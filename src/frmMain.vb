@@ -28,115 +28,119 @@ Public Class frmMain
             MsgBox("域名不能为空")
             Exit Sub
         End If
+        SyncLock tempLock
 
-        Dim strData, strDataId, strCmd, strCmdId, strDoAdd, strDoAddId, strConfirm, strConfirmId As String
-        Dim ErrorMessage, ErrorCode, ErrorMessageId, ErrorCodeId As String
+            Dim strData, strDataId, strCmd, strCmdId, strDoAdd, strDoAddId, strConfirm, strConfirmId As String
+            Dim ErrorMessage, ErrorCode, ErrorMessageId, ErrorCodeId As String
 
-        strData = "login_email=" & txtUserName.Text & "&login_password=" & txtPassword.Text & "&format=xml&domain=" & txtAddDomain.Text
-        strCmd = "Domain.Create"
-        Try
-            SendCommand(strData, strCmd)
-        Catch ex As Exception
-            MsgBox("操作失败，请检查网络设置后重试。")
-            Exit Sub
-        End Try
-        ErrorCode = checkCode().Split("|").GetValue(0).ToString
-        ErrorMessage = checkCode().Split("|").GetValue(1).ToString
-
-        If ErrorCode = 1 Then
-
-            Dim domainid As String = ""
-            Dim doc As New XmlDocument()
-            doc.Load(Application.StartupPath & "\" & "temp.xml")
-
-            Dim xx As XmlNode = doc.SelectSingleNode("/dnspod/domain/id")
-            domainid = xx.InnerText
-
-            strDataId = "login_email=" & txtUserName.Text & "&login_password=" & txtPassword.Text & "&format=xml&domain_id=" & domainid & "&sub_domain=*&record_type=1&record_line=1&mx=10&ttl=3600&value=" & getIP()
-            strCmdId = "Record.Create"
+            strData = "login_email=" & Uri.EscapeDataString(txtUserName.Text) & "&login_password=" & Uri.EscapeDataString(txtPassword.Text) & "&format=xml&domain=" & Uri.EscapeDataString(txtAddDomain.Text)
+            strCmd = "Domain.Create"
             Try
-                SendCommand(strDataId, strCmdId)
+                SendCommand(strData, strCmd)
             Catch ex As Exception
                 MsgBox("操作失败，请检查网络设置后重试。")
                 Exit Sub
             End Try
+            ErrorCode = checkCode().Split("|").GetValue(0).ToString
+            ErrorMessage = checkCode().Split("|").GetValue(1).ToString
 
-            strDataId = "login_email=" & txtUserName.Text & "&login_password=" & txtPassword.Text & "&format=xml&domain_id=" & domainid & "&sub_domain=@&record_type=1&record_line=1&mx=10&ttl=3600&value=" & getIP()
-            strCmdId = "Record.Create"
-            Try
-                SendCommand(strDataId, strCmdId)
-            Catch ex As Exception
-                MsgBox("操作失败，请检查网络设置后重试。")
-                Exit Sub
-            End Try
+            If ErrorCode = 1 Then
+
+                Dim domainid As String = ""
+                Dim doc As New XmlDocument()
+                doc.Load("temp.xml")
+
+                Dim xx As XmlNode = doc.SelectSingleNode("/dnspod/domain/id")
+                domainid = xx.InnerText
+
+                strDataId = "login_email=" & Uri.EscapeDataString(txtUserName.Text) & "&login_password=" & Uri.EscapeDataString(txtPassword.Text) & "&format=xml&domain_id=" & domainid & "&sub_domain=*&record_type=1&record_line=1&mx=10&ttl=3600&value=" & getIP()
+                strCmdId = "Record.Create"
+                Try
+                    SendCommand(strDataId, strCmdId)
+                Catch ex As Exception
+                    MsgBox("操作失败，请检查网络设置后重试。")
+                    Exit Sub
+                End Try
+
+                strDataId = "login_email=" & Uri.EscapeDataString(txtUserName.Text) & "&login_password=" & Uri.EscapeDataString(txtPassword.Text) & "&format=xml&domain_id=" & domainid & "&sub_domain=@&record_type=1&record_line=1&mx=10&ttl=3600&value=" & getIP()
+                strCmdId = "Record.Create"
+                Try
+                    SendCommand(strDataId, strCmdId)
+                Catch ex As Exception
+                    MsgBox("操作失败，请检查网络设置后重试。")
+                    Exit Sub
+                End Try
 
 
-        End If
-        MsgBox(ErrorMessage)
+            End If
+            MsgBox(ErrorMessage)
 
-        strDoAdd = "login_email=" & txtUserName.Text & "&login_password=" & txtPassword.Text & "&format=xml"
-        strConfirm = "Domain.List"
-        Try
-            SendCommand(strDoAdd, strConfirm)
-        Catch ex As Exception
-            MsgBox("操作失败，请检查网络设置后重试。")
-            Exit Sub
-        End Try
-        ErrorCodeId = checkCode().Split("|").GetValue(0).ToString
-        ErrorMessageId = checkCode().Split("|").GetValue(1).ToString
-
-        If ErrorCodeId = 1 Then
-
-            ListBox1.Items.Clear()
-            getDomainList()
-        Else
-            MsgBox(ErrorMessageId)
-        End If
-    End Sub
-
-    Private Sub btnDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDel.Click
-        Dim strData, strCmd, strDo As String
-        Dim strDelDom As String = ListBox1.SelectedItem.ToString
-        Dim ErrorMessage, ErrorCode As String
-
-        strData = "login_email=" & txtUserName.Text & "&login_password=" & txtPassword.Text & "&format=xml&domain_id=" & searchId(strDelDom)
-        strCmd = "Domain.Remove"
-        Try
-            SendCommand(strData, strCmd)
-        Catch ex As Exception
-            MsgBox("操作失败，请检查网络设置后重试。")
-            Exit Sub
-        End Try
-
-        ErrorCode = checkCode().Split("|").GetValue(0)
-        ErrorMessage = checkCode().Split("|").GetValue(1)
-
-        If ErrorCode = "1" Then
-
-            Dim strDoList, strConfirm As String
-
-            strDoList = "login_email=" & txtUserName.Text & "&login_password=" & txtPassword.Text & "&format=xml"
+            strDoAdd = "login_email=" & Uri.EscapeDataString(txtUserName.Text) & "&login_password=" & Uri.EscapeDataString(txtPassword.Text) & "&format=xml"
             strConfirm = "Domain.List"
             Try
-                SendCommand(strDoList, strConfirm)
+                SendCommand(strDoAdd, strConfirm)
             Catch ex As Exception
                 MsgBox("操作失败，请检查网络设置后重试。")
                 Exit Sub
             End Try
-            Dim ErrorCode1, ErrorMessage1 As String
-            ErrorCode1 = checkCode().Split("|").GetValue(0).ToString
-            ErrorMessage1 = checkCode().Split("|").GetValue(1).ToString
-            If ErrorCode1 = 1 Then
+            ErrorCodeId = checkCode().Split("|").GetValue(0).ToString
+            ErrorMessageId = checkCode().Split("|").GetValue(1).ToString
+
+            If ErrorCodeId = 1 Then
 
                 ListBox1.Items.Clear()
                 getDomainList()
             Else
-                MsgBox(ErrorMessage1)
+                MsgBox(ErrorMessageId)
             End If
-            MsgBox(ErrorMessage)
-        End If
-        btnDel.Enabled = False
-        btnManger.Enabled = False
+        End SyncLock
+    End Sub
+
+    Private Sub btnDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDel.Click
+        SyncLock tempLock
+            Dim strData, strCmd, strDo As String
+            Dim strDelDom As String = ListBox1.SelectedItem.ToString
+            Dim ErrorMessage, ErrorCode As String
+
+            strData = "login_email=" & Uri.EscapeDataString(txtUserName.Text) & "&login_password=" & Uri.EscapeDataString(txtPassword.Text) & "&format=xml&domain_id=" & searchId(strDelDom)
+            strCmd = "Domain.Remove"
+            Try
+                SendCommand(strData, strCmd)
+            Catch ex As Exception
+                MsgBox("操作失败，请检查网络设置后重试。")
+                Exit Sub
+            End Try
+
+            ErrorCode = checkCode().Split("|").GetValue(0)
+            ErrorMessage = checkCode().Split("|").GetValue(1)
+
+            If ErrorCode = "1" Then
+
+                Dim strDoList, strConfirm As String
+
+                strDoList = "login_email=" & Uri.EscapeDataString(txtUserName.Text) & "&login_password=" & Uri.EscapeDataString(txtPassword.Text) & "&format=xml"
+                strConfirm = "Domain.List"
+                Try
+                    SendCommand(strDoList, strConfirm)
+                Catch ex As Exception
+                    MsgBox("操作失败，请检查网络设置后重试。")
+                    Exit Sub
+                End Try
+                Dim ErrorCode1, ErrorMessage1 As String
+                ErrorCode1 = checkCode().Split("|").GetValue(0).ToString
+                ErrorMessage1 = checkCode().Split("|").GetValue(1).ToString
+                If ErrorCode1 = 1 Then
+
+                    ListBox1.Items.Clear()
+                    getDomainList()
+                Else
+                    MsgBox(ErrorMessage1)
+                End If
+                MsgBox(ErrorMessage)
+            End If
+            btnDel.Enabled = False
+            btnManger.Enabled = False
+        End SyncLock
 
 
     End Sub
@@ -202,8 +206,10 @@ Public Class frmMain
         If System.IO.File.Exists("config.txt") = True Then
             strConfigArr = System.IO.File.ReadAllText("config.txt").Split("|")
             txtUserName.Text = strConfigArr(0)
-            txtPassword.Text = strConfigArr(1)
-            chkRemberPassword.Checked = strConfigArr(3)
+            ' The password may hold "|" itself: it is all that stands between the first field and
+            ' the last two.
+            txtPassword.Text = String.Join("|", strConfigArr, 1, strConfigArr.Length - 3)
+            chkRemberPassword.Checked = strConfigArr(strConfigArr.Length - 1)
         End If
 
     End Sub
@@ -272,6 +278,8 @@ Public Class frmMain
 
     Public Sub SendCommand(ByVal strData As String, ByVal strCmd As String)
 
+        ' A command that fails leaves no reply, so an earlier reply is never read as its own.
+        IO.File.Delete("temp.xml")
         Dim client As WebClient = New WebClient()
         client.Headers.Add("Content-Type", "application/x-www-form-urlencoded")
 
@@ -294,6 +302,7 @@ Public Class frmMain
         Dim ErrorCode As String = ""
         Dim ErrorMessage As String = ""
         Dim doc As New XmlDocument()
+        If Not IO.File.Exists("temp.xml") Then Return "|"
         doc.Load("temp.xml")
         Dim nodelist As XmlNodeList = doc.SelectSingleNode("/dnspod/status").ChildNodes
         For Each node As XmlNode In nodelist
@@ -316,13 +325,13 @@ Public Class frmMain
     Private Sub getDomainList()
 
         Dim deDomainList, strData, strCmd As String
-        strData = "login_email=" & txtUserName.Text & "&login_password=" & txtPassword.Text & "&format=xml"
+        strData = "login_email=" & Uri.EscapeDataString(txtUserName.Text) & "&login_password=" & Uri.EscapeDataString(txtPassword.Text) & "&format=xml"
         strCmd = "Domain.List"
         Try
             SendCommand(strData, strCmd)
         Catch ex As Exception
-            lblCurState.Text = "尚未登录，请检查网络设置后重试。"
-            ListBox1.Items.Clear()
+            toUi(Sub() lblCurState.Text = "尚未登录，请检查网络设置后重试。")
+            toUi(AddressOf clearList)
             Exit Sub
         End Try
 
@@ -330,7 +339,7 @@ Public Class frmMain
 
         If ErrorCode = "1" Then
 
-            ListBox1.Items.Clear()
+            toUi(AddressOf clearList)
             strDomainId = ""
             Dim doc As New XmlDocument()
             doc.Load("temp.xml")
@@ -347,7 +356,7 @@ Public Class frmMain
                     End If
 
                     If ce.Name = "name" Then
-                        ListBox1.Items.Add(ce.InnerText)
+                        toUi(Sub() ListBox1.Items.Add(ce.InnerText))
                     End If
 
                 Next
@@ -355,149 +364,176 @@ Public Class frmMain
         End If
     End Sub
 
+    ' Items.Clear raises no SelectedIndexChanged, so the buttons that need a selection are set here.
+    Private Sub clearList()
+        ListBox1.Items.Clear()
+        ListBox1_SelectedIndexChanged(ListBox1, EventArgs.Empty)
+    End Sub
+
+    ' Changes the controls on the thread that made them. A background thread hands the change on
+    ' without waiting, so it never waits for a window that waits for tempLock. The thread is kept
+    ' because Load, which starts the background threads, runs under Mono before InvokeRequired tells.
+    ReadOnly uiThread As Threading.Thread = Threading.Thread.CurrentThread
+    Private Sub toUi(ByVal change As MethodInvoker)
+        If Threading.Thread.CurrentThread IsNot uiThread Then
+            BeginInvoke(change)
+        Else
+            change()
+        End If
+    End Sub
+
+    ' Held from a command until its reply in temp.xml has been read, by the window and the
+    ' background update alike.
+    Friend Shared tempLock As New Object
     Dim strDomainId As String = ""
     Dim strRecord As String = ""
     Dim i As Integer = 0
     Private Sub updateRecordList()
-        Dim prs As String = ""
-        lblCurState.Text = "正在登录服务器。。。"
-        getDomainList()
-        Dim ErrorCode As String = checkCode().Split("|").GetValue(0).ToString
-        Dim ErrorMessage As String = checkCode().Split("|").GetValue(1).ToString
+        SyncLock tempLock
+            Dim prs As String = ""
+            toUi(Sub() lblCurState.Text = "正在登录服务器。。。")
+            getDomainList()
+            Dim ErrorCode As String = checkCode().Split("|").GetValue(0).ToString
+            Dim ErrorMessage As String = checkCode().Split("|").GetValue(1).ToString
 
-        If ErrorCode = "1" Then
+            If ErrorCode = "1" Then
 
-            Dim strData, strCmd As String
-            strData = "login_email=" & txtUserName.Text & "&login_password=" & txtPassword.Text & "&format=xml"
+                Dim strData, strCmd As String
+                strData = "login_email=" & Uri.EscapeDataString(txtUserName.Text) & "&login_password=" & Uri.EscapeDataString(txtPassword.Text) & "&format=xml"
 
 
-            strRecord = ""
-            Dim aDomainId As String() = strDomainId.Split("|")
+                strRecord = ""
+                Dim aDomainId As String() = strDomainId.Split("|")
 
-            Dim myIP As String = getIP()
+                Dim myIP As String = getIP()
 
-            Dim hasA As Boolean = False
-            For Each str As String In aDomainId
-                If str = "" Then
-                    Exit For
-                End If
-                'List记录列表纪录
-                Dim ErrorRecordCode, ErrorRecordMessage, strListCmd, strListData As String
-                strListCmd = "Record.List"
-                strListData = strData & "&domain_id=" & str
-                Try
-                    SendCommand(strListData, strListCmd)
-                Catch ex As Exception
-                    Exit Sub
-                End Try
+                Dim hasA As Boolean = False
+                For Each str As String In aDomainId
+                    If str = "" Then
+                        Exit For
+                    End If
+                    'List记录列表纪录
+                    Dim ErrorRecordCode, ErrorRecordMessage, strListCmd, strListData As String
+                    strListCmd = "Record.List"
+                    strListData = strData & "&domain_id=" & str
+                    Try
+                        SendCommand(strListData, strListCmd)
+                    Catch ex As Exception
+                        toUi(Sub() btnLogin.Enabled = True)
+                        Exit Sub
+                    End Try
 
-                ErrorRecordCode = checkCode().Split("|").GetValue(0).ToString
-                ErrorRecordMessage = checkCode().Split("|").GetValue(1).ToString
-                If ErrorRecordCode = "1" Then
+                    ErrorRecordCode = checkCode().Split("|").GetValue(0).ToString
+                    ErrorRecordMessage = checkCode().Split("|").GetValue(1).ToString
+                    If ErrorRecordCode = "1" Then
 
-                    hasA = False
+                        hasA = False
 
-                    Dim doc As New XmlDocument()
-                    doc.Load("temp.xml")
-                    Dim xx As XmlNodeList = doc.SelectSingleNode("/dnspod/records").ChildNodes
-                    For Each node As XmlNode In xx
-                        Dim e As XmlElement = CType(node, XmlElement)
-                        Dim childnode As XmlNodeList = e.ChildNodes
+                        Dim doc As New XmlDocument()
+                        doc.Load("temp.xml")
+                        Dim xx As XmlNodeList = doc.SelectSingleNode("/dnspod/records").ChildNodes
+                        For Each node As XmlNode In xx
+                            Dim e As XmlElement = CType(node, XmlElement)
+                            Dim childnode As XmlNodeList = e.ChildNodes
 
-                        Dim pr As String = ""
-                        For Each Cnodes As XmlNode In childnode
+                            Dim pr As String = ""
+                            For Each Cnodes As XmlNode In childnode
 
-                            Dim ce As XmlElement = CType(Cnodes, XmlElement)
-                            If ce.Name = "id" Then
-                                strRecord = "&domain_id=" & str & "&record_id=" & ce.InnerText
-                            End If
-
-                            If ce.Name = "name" Then
-                                strRecord = strRecord & "&sub_domain=" & ce.InnerText
-                            End If
-                            If ce.Name = "type" Then
-                                strRecord = strRecord & "&record_type=" & ce.InnerText
-                                If ce.InnerText = "1" Or ce.InnerText = "3" Then
-                                    hasA = True
-                                    prs = ""
-                                    If ce.InnerText = "3" Then
-                                        prs = "."
-                                    End If
-
-                                Else
-                                    hasA = False
+                                Dim ce As XmlElement = CType(Cnodes, XmlElement)
+                                If ce.Name = "id" Then
+                                    strRecord = "&domain_id=" & str & "&record_id=" & ce.InnerText
                                 End If
 
-                            End If
-                            If ce.Name = "line" Then
-                                strRecord = strRecord & "&record_line=" & ce.InnerText
-                            End If
-                            If ce.Name = "mx" Then
-                                strRecord = strRecord & "&mx=" & ce.InnerText
-                            End If
-                            If ce.Name = "ttl" Then
-                                strRecord = strRecord & "&ttl=" & ce.InnerText
-                            End If
-                            If ce.Name = "value" Then
-                                strRecord = strRecord & "&value=" & myIP & prs
+                                If ce.Name = "name" Then
+                                    strRecord = strRecord & "&sub_domain=" & ce.InnerText
+                                End If
+                                If ce.Name = "type" Then
+                                    strRecord = strRecord & "&record_type=" & ce.InnerText
+                                    If ce.InnerText = "1" Or ce.InnerText = "3" Then
+                                        hasA = True
+                                        prs = ""
+                                        If ce.InnerText = "3" Then
+                                            prs = "."
+                                        End If
+
+                                    Else
+                                        hasA = False
+                                    End If
+
+                                End If
+                                If ce.Name = "line" Then
+                                    strRecord = strRecord & "&record_line=" & ce.InnerText
+                                End If
+                                If ce.Name = "mx" Then
+                                    strRecord = strRecord & "&mx=" & ce.InnerText
+                                End If
+                                If ce.Name = "ttl" Then
+                                    strRecord = strRecord & "&ttl=" & ce.InnerText
+                                End If
+                                If ce.Name = "value" Then
+                                    strRecord = strRecord & "&value=" & myIP & prs
+                                End If
+
+                            Next
+
+                            If hasA = True Then
+                                Try
+                                    SendCommand(strData & strRecord, "Record.Modify")
+                                Catch exwww As Exception
+                                    toUi(Sub() lblCurState.Text = "尚未登录")
+                                    toUi(Sub() btnLogin.Enabled = True)
+                                    Exit Sub
+                                End Try
                             End If
 
                         Next
 
-                        If hasA = True Then
-                            Try
-                                SendCommand(strData & strRecord, "Record.Modify")
-                            Catch exwww As Exception
-                                lblCurState.Text = "尚未登录"
-                                Exit Sub
-                            End Try
-                        End If
+                    End If
+                Next
+                toUi(Sub() lblCurState.Text = "域名信息更新成功")
 
-                    Next
+                toUi(Sub() ListBox1.Enabled = True)
 
-                End If
-            Next
-            lblCurState.Text = "域名信息更新成功"
-
-            ListBox1.Enabled = True
-
-        Else
-            lblCurState.Text = "尚未登录"
-            ListBox1.Items.Clear()
-        End If
-        btnLogin.Enabled = True
+            Else
+                toUi(Sub() lblCurState.Text = "尚未登录")
+                toUi(AddressOf clearList)
+            End If
+            toUi(Sub() btnLogin.Enabled = True)
+        End SyncLock
 
     End Sub
 
     Public Function searchId(ByVal strName As String) As String
 
-        Dim strListCmd, strListdata As String
-        strListdata = "login_email=" & txtUserName.Text & "&login_password=" & txtPassword.Text & "&format=xml"
-        strListCmd = "Domain.List"
-        Dim ErrorCode, ErrorMessage As String
-        Try
-            SendCommand(strListdata, strListCmd)
-        Catch ex As Exception
-            MsgBox("操作失败，请检查网络设置后重试。")
-            Return 0
-        End Try
-        ErrorCode = checkCode().Split("|").GetValue(0).ToString
-        ErrorMessage = checkCode().Split("|").GetValue(1).ToString
-        If ErrorCode = "1" Then
+        SyncLock tempLock
+            Dim strListCmd, strListdata As String
+            strListdata = "login_email=" & Uri.EscapeDataString(txtUserName.Text) & "&login_password=" & Uri.EscapeDataString(txtPassword.Text) & "&format=xml"
+            strListCmd = "Domain.List"
+            Dim ErrorCode, ErrorMessage As String
+            Try
+                SendCommand(strListdata, strListCmd)
+            Catch ex As Exception
+                MsgBox("操作失败，请检查网络设置后重试。")
+                Return 0
+            End Try
+            ErrorCode = checkCode().Split("|").GetValue(0).ToString
+            ErrorMessage = checkCode().Split("|").GetValue(1).ToString
+            If ErrorCode = "1" Then
 
-            Dim doc As New XmlDocument()
-            doc.Load("temp.xml")
-            Dim xx As XmlNode = doc.DocumentElement
-            Dim xpathEx As String = "descendant::domain[name='" & strName & "']"
-            Dim xRoot As XmlNode = xx.SelectSingleNode(xpathEx)
-            Dim s_id As String = xRoot.FirstChild.InnerText
+                Dim doc As New XmlDocument()
+                doc.Load("temp.xml")
+                Dim xx As XmlNode = doc.DocumentElement
+                Dim xpathEx As String = "descendant::domain[name='" & strName & "']"
+                Dim xRoot As XmlNode = xx.SelectSingleNode(xpathEx)
+                Dim s_id As String = xRoot.FirstChild.InnerText
 
-            Return s_id
+                Return s_id
 
-        Else
-            MsgBox(ErrorMessage)
-            Return 0
-        End If
+            Else
+                MsgBox(ErrorMessage)
+                Return 0
+            End If
+        End SyncLock
     End Function
 
     Private Sub doUpdate()
@@ -505,14 +541,14 @@ Public Class frmMain
             Dim find As String = getIP()
             If find <> "0.0.0.0" Then
                 If lblLastIP.Text <> find And txtUserName.Text <> "" And txtPassword.Text <> "" Then
-                    lblLastIP.Text = find
-                    btnLogin.Enabled = False
+                    toUi(Sub() lblLastIP.Text = find)
+                    toUi(Sub() btnLogin.Enabled = False)
                     updateRecordList()
                 End If
             Else
-                lblCurState.Text = "尚未登录，请检查网络设置后重试。"
-                lblLastIP.Text = find
-                ListBox1.Items.Clear()
+                toUi(Sub() lblCurState.Text = "尚未登录，请检查网络设置后重试。")
+                toUi(Sub() lblLastIP.Text = find)
+                toUi(AddressOf clearList)
             End If
             Dim au As TimeSpan = New TimeSpan(0, 0, 60)
             System.Threading.Thread.Sleep(au)
@@ -530,8 +566,8 @@ Public Class frmMain
     Private Sub getGg()
         Dim au As TimeSpan = New TimeSpan(0, 30, 0)
         Do
-            WebBrowser1.Url = New System.Uri(ConfigurationManager.AppSettings("PortalUrl") & "ddns/")
-            WebBrowser1.Update()
+            toUi(Sub() WebBrowser1.Url = New System.Uri(ConfigurationManager.AppSettings("PortalUrl") & "ddns/"))
+            toUi(AddressOf WebBrowser1.Update)
             System.Threading.Thread.Sleep(au)
         Loop
     End Sub

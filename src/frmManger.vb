@@ -15,7 +15,7 @@ Public Class frmManger
     ''' Login and domain prefix shared by every request here; each command appends its own fields,
     ''' each starting with "&amp;".
     ''' </summary>
-    Dim strData = "login_email=" + frmMain.txtUserName.Text + "&login_password=" + frmMain.txtPassword.Text + "&format=xml&domain_id=" + frmMain.searchId(strName)
+    Dim strData = "login_email=" + Uri.EscapeDataString(frmMain.txtUserName.Text) + "&login_password=" + Uri.EscapeDataString(frmMain.txtPassword.Text) + "&format=xml&domain_id=" + frmMain.searchId(strName)
 
 #End Region
 
@@ -80,63 +80,72 @@ Public Class frmManger
     End Sub
 
     Private Sub LoadData()
-        ' Delete and Modify read CurrentRow, so they stay off until a row is clicked.
-        btnDel.Enabled = False
-        btnModify.Enabled = False
-        Dim myds As DataSet
-        ' 在显示前更新
-        Dim myCommand = "Record.List"
-        Try
-            ' If the request throws, the grid keeps its previous contents and Delete/Modify stay
-            ' disabled.
-            frmMain.SendCommand(strData, myCommand)
-        Catch ex As Exception
-            Exit Sub
-        End Try
-        ' 改动字段
-        ChgField()
+        SyncLock frmMain.tempLock
+            ' Delete and Modify read CurrentRow, so they stay off until a row is clicked.
+            btnDel.Enabled = False
+            btnModify.Enabled = False
+            Dim myds As DataSet
+            ' 在显示前更新
+            Dim myCommand = "Record.List"
+            Try
+                ' If the request throws, the grid keeps its previous contents and Delete/Modify stay
+                ' disabled.
+                frmMain.SendCommand(strData, myCommand)
+            Catch ex As Exception
+                Exit Sub
+            End Try
+            ' 改动字段
+            ChgField()
 
-        '绑定数据
-        myds = New DataSet
-        myds.Clear()
-        ' ReadXml infers one table per repeated element; the record elements become the "record"
-        ' table, and their children become the columns used below.
-        myds.ReadXml("temp.xml")
-        dgvList.DataSource = myds
-        dgvList.DataMember = "record"
+            '绑定数据
+            myds = New DataSet
+            myds.Clear()
+            ' ReadXml infers one table per repeated element; the record elements become the "record"
+            ' table, and their children become the columns used below.
+            myds.ReadXml("temp.xml")
+            ' A domain without records, or a refused list, has no record elements and so no table: the
+            ' grid is emptied.
+            If myds.Tables("record") Is Nothing Then
+                dgvList.DataSource = Nothing
+                Exit Sub
+            End If
+            dgvList.DataSource = myds
+            dgvList.DataMember = "record"
 
-        '分配表头
-        dgvList.Columns("name").DisplayIndex = 0
-        dgvList.Columns("name").HeaderText = "主机记录"
-        dgvList.Columns("name").Width = 80
+            '分配表头
+            dgvList.Columns("name").DisplayIndex = 0
+            dgvList.Columns("name").HeaderText = "主机记录"
+            dgvList.Columns("name").Width = 80
 
-        dgvList.Columns("type").DisplayIndex = 1
-        dgvList.Columns("type").HeaderText = "记录类型"
-        dgvList.Columns("type").Width = 85
+            dgvList.Columns("type").DisplayIndex = 1
+            dgvList.Columns("type").HeaderText = "记录类型"
+            dgvList.Columns("type").Width = 85
 
-        dgvList.Columns("line").DisplayIndex = 2
-        dgvList.Columns("line").HeaderText = "线路"
-        dgvList.Columns("line").Width = 35
+            dgvList.Columns("line").DisplayIndex = 2
+            dgvList.Columns("line").HeaderText = "线路"
+            dgvList.Columns("line").Width = 35
 
-        dgvList.Columns("value").DisplayIndex = 3
-        dgvList.Columns("value").HeaderText = "记录值"
-        dgvList.Columns("value").Width = 170
+            dgvList.Columns("value").DisplayIndex = 3
+            dgvList.Columns("value").HeaderText = "记录值"
+            dgvList.Columns("value").Width = 170
 
-        dgvList.Columns("mx").DisplayIndex = 4
-        dgvList.Columns("mx").HeaderText = "MX优先级"
-        dgvList.Columns("mx").Width = 60
+            dgvList.Columns("mx").DisplayIndex = 4
+            dgvList.Columns("mx").HeaderText = "MX优先级"
+            dgvList.Columns("mx").Width = 60
 
-        dgvList.Columns("ttl").DisplayIndex = 5
-        dgvList.Columns("ttl").HeaderText = "TTL"
-        dgvList.Columns("ttl").Width = 40
+            dgvList.Columns("ttl").DisplayIndex = 5
+            dgvList.Columns("ttl").HeaderText = "TTL"
+            dgvList.Columns("ttl").Width = 40
 
-        '隐藏检索列
-        dgvList.Columns("id").Visible = False
-        dgvList.Columns("enabled").Visible = False
-        dgvList.Columns("updated_on").Visible = False
+            '隐藏检索列
+            dgvList.Columns("id").Visible = False
+            dgvList.Columns("enabled").Visible = False
+            dgvList.Columns("updated_on").Visible = False
+        End SyncLock
     End Sub
 
     Private Sub dgvList_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgvList.MouseClick
+        If dgvList.CurrentRow Is Nothing Then Exit Sub
         btnDel.Enabled = True
         btnModify.Enabled = True
         ' 判断是否能
@@ -168,12 +177,12 @@ Public Class frmManger
         Dim errMessage As String
         xmldoc = New XmlDocument
         xmldoc.Load("temp.xml")
-        '取得指定节点的一级子节点列表
-        objnodelist = xmldoc.SelectSingleNode("/dnspod/records").ChildNodes
         ' checkCode is "code|message". Only code "1" counts as success.
         errCode = frmMain.checkCode.Split("|").GetValue(0).ToString()
         errMessage = frmMain.checkCode.Split("|").GetValue(1).ToString()
         If errCode = "1" Then
+            '取得指定节点的一级子节点列表
+            objnodelist = xmldoc.SelectSingleNode("/dnspod/records").ChildNodes
             Dim objnode As XmlNode
             For Each objnode In objnodelist
                 Dim xnl As XmlNodeList
@@ -237,51 +246,54 @@ Public Class frmManger
 
 #Region "在添加框输入数据后添加数据"
     Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
-        If txtSub_Domain.Text = "" Or cmbRecord_Type.Text = "" Or cmbLine_Type.Text = "" Or txtValue.Text = "" Or cmbMX.Text = "" Or txtTTL.Text = "" Then
-            MsgBox("参数输入不全")
-        Else
-            ' 解析记录值
-            If cmbRecord_Type.Text = "CNAME" Or cmbRecord_Type.Text = "MX" Then
-                ' The adjusted value is written back into txtValue, so the box shows exactly what
-                ' is sent.
-                txtValue.Text = txtValue.Text.TrimEnd(".") + "."
+        SyncLock frmMain.tempLock
+            If txtSub_Domain.Text = "" Or cmbRecord_Type.Text = "" Or cmbLine_Type.Text = "" Or txtValue.Text = "" Or cmbMX.Text = "" Or txtTTL.Text = "" Then
+                MsgBox("参数输入不全")
             Else
-                txtValue.Text = txtValue.Text.TrimEnd(".")
-            End If
-
-            Dim postData As String
-            Dim myCommand = "Record.Create"
-            Dim parameter As String = ""
-            parameter = "&sub_domain=" + txtSub_Domain.Text
-            ' SelectedIndex + 1 must equal the numeric type code decoded in ChgField (A=1 …
-            ' AAAA=7), so the combo item order must match that list. Text matching no item gives
-            ' index -1, sent as 0.
-            parameter = parameter + "&record_type=" + (cmbRecord_Type.SelectedIndex + 1).ToString()
-            ' Same rule for lines: 通用=1, 电信=2, 网通=3, 教育网=4.
-            parameter = parameter + "&record_line=" + (cmbLine_Type.SelectedIndex + 1).ToString()
-            ' Item 0 is "非MX记录", so the index equals the priority: "5" sends mx=5, non-MX sends
-            ' mx=0.
-            parameter = parameter + "&mx=" + cmbMX.SelectedIndex.ToString()
-            parameter = parameter + "&ttl=" + txtTTL.Text
-            parameter = parameter + "&value=" + txtValue.Text
-
-            postData = strData + parameter
-            Dim errCode As String
-            Dim errMessage As String
-            Try
-                frmMain.SendCommand(postData, myCommand)
-                errCode = frmMain.checkCode.Split("|").GetValue(0).ToString()
-                errMessage = frmMain.checkCode.Split("|").GetValue(1).ToString()
-                If errCode = "1" Then
-                    MsgBox("记录添加成功")
-                    ' Reloading also disables Delete/Modify again until a new row is clicked.
-                    LoadData()
+                ' 解析记录值
+                If cmbRecord_Type.Text = "CNAME" Or cmbRecord_Type.Text = "MX" Then
+                    ' The adjusted value is written back into txtValue, so the box shows exactly what
+                    ' is sent.
+                    txtValue.Text = txtValue.Text.TrimEnd(".") + "."
                 Else
-                    MsgBox(errMessage)
+                    txtValue.Text = txtValue.Text.TrimEnd(".")
                 End If
-            Catch ex As Exception
-            End Try
-        End If
+
+                Dim postData As String
+                Dim myCommand = "Record.Create"
+                Dim parameter As String = ""
+                parameter = "&sub_domain=" + Uri.EscapeDataString(txtSub_Domain.Text)
+                ' SelectedIndex + 1 must equal the numeric type code decoded in ChgField (A=1 …
+                ' AAAA=7), so the combo item order must match that list. Text matching no item gives
+                ' index -1, sent as 0.
+                parameter = parameter + "&record_type=" + (cmbRecord_Type.SelectedIndex + 1).ToString()
+                ' Same rule for lines: 通用=1, 电信=2, 网通=3, 教育网=4.
+                parameter = parameter + "&record_line=" + (cmbLine_Type.SelectedIndex + 1).ToString()
+                ' Item 0 is "非MX记录", so the index equals the priority: "5" sends mx=5, non-MX sends
+                ' mx=0.
+                parameter = parameter + "&mx=" + cmbMX.SelectedIndex.ToString()
+                parameter = parameter + "&ttl=" + txtTTL.Text
+                parameter = parameter + "&value=" + Uri.EscapeDataString(txtValue.Text)
+
+                postData = strData + parameter
+                Dim errCode As String
+                Dim errMessage As String
+                Try
+                    frmMain.SendCommand(postData, myCommand)
+                    errCode = frmMain.checkCode.Split("|").GetValue(0).ToString()
+                    errMessage = frmMain.checkCode.Split("|").GetValue(1).ToString()
+                    If errCode = "1" Then
+                        MsgBox("记录添加成功")
+                        ' Reloading also disables Delete/Modify again until a new row is clicked.
+                        LoadData()
+                    Else
+                        MsgBox(errMessage)
+                    End If
+                Catch ex As Exception
+                    MsgBox("操作失败，请检查网络设置后重试。")
+                End Try
+            End If
+        End SyncLock
     End Sub
 
 #End Region
@@ -293,55 +305,17 @@ Public Class frmManger
             cmbMX.Text = 1
         Else
             cmbMX.Enabled = False
-            cmbMX.Text = 0
+            cmbMX.Text = "非MX记录"
         End If
     End Sub
 
     Private Sub btnDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDel.Click
-        Dim postData As String
-        Dim myCommand = "Record.Remove"
-        Dim parameter As String = ""
-        ' The record id comes from the hidden "id" column of the selected row.
-        parameter = "&record_id=" + dgvList.Item(dgvList.Columns("id").Index, dgvList.CurrentRow.Index).Value.ToString
-        postData = strData + parameter
-        Dim errCode As String
-        Dim errMessage As String
-        Try
-            frmMain.SendCommand(postData, myCommand)
-            errCode = frmMain.checkCode.Split("|").GetValue(0).ToString()
-            errMessage = frmMain.checkCode.Split("|").GetValue(1).ToString()
-            If errCode = "1" Then
-                MsgBox("记录删除成功")
-                LoadData()
-            Else
-                MsgBox(errMessage)
-            End If
-        Catch ex As Exception
-        End Try
-    End Sub
-
-    Private Sub btnModify_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnModify.Click
-        If txtSub_Domain.Text = "" Or cmbRecord_Type.Text = "" Or cmbLine_Type.Text = "" Or txtValue.Text = "" Or cmbMX.Text = "" Or txtTTL.Text = "" Then
-            MsgBox("参数输入不全")
-        Else
-            ' 解析记录值
-            If cmbRecord_Type.Text = "CNAME" Or cmbRecord_Type.Text = "MX" Then
-                txtValue.Text = txtValue.Text.TrimEnd(".") + "."
-            Else
-                txtValue.Text = txtValue.Text.TrimEnd(".")
-            End If
-
+        SyncLock frmMain.tempLock
             Dim postData As String
-            Dim myCommand = "Record.Modify"
+            Dim myCommand = "Record.Remove"
             Dim parameter As String = ""
+            ' The record id comes from the hidden "id" column of the selected row.
             parameter = "&record_id=" + dgvList.Item(dgvList.Columns("id").Index, dgvList.CurrentRow.Index).Value.ToString
-            parameter = parameter + "&sub_domain=" + txtSub_Domain.Text
-            parameter = parameter + "&record_type=" + (cmbRecord_Type.SelectedIndex + 1).ToString()
-            parameter = parameter + "&record_line=" + (cmbLine_Type.SelectedIndex + 1).ToString()
-            parameter = parameter + "&mx=" + cmbMX.SelectedIndex.ToString()
-            parameter = parameter + "&ttl=" + txtTTL.Text
-            parameter = parameter + "&value=" + txtValue.Text
-
             postData = strData + parameter
             Dim errCode As String
             Dim errMessage As String
@@ -350,14 +324,58 @@ Public Class frmManger
                 errCode = frmMain.checkCode.Split("|").GetValue(0).ToString()
                 errMessage = frmMain.checkCode.Split("|").GetValue(1).ToString()
                 If errCode = "1" Then
-                    MsgBox("记录修改成功")
+                    MsgBox("记录删除成功")
                     LoadData()
                 Else
                     MsgBox(errMessage)
                 End If
             Catch ex As Exception
+                MsgBox("操作失败，请检查网络设置后重试。")
             End Try
-        End If
+        End SyncLock
+    End Sub
+
+    Private Sub btnModify_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnModify.Click
+        SyncLock frmMain.tempLock
+            If txtSub_Domain.Text = "" Or cmbRecord_Type.Text = "" Or cmbLine_Type.Text = "" Or txtValue.Text = "" Or cmbMX.Text = "" Or txtTTL.Text = "" Then
+                MsgBox("参数输入不全")
+            Else
+                ' 解析记录值
+                If cmbRecord_Type.Text = "CNAME" Or cmbRecord_Type.Text = "MX" Then
+                    txtValue.Text = txtValue.Text.TrimEnd(".") + "."
+                Else
+                    txtValue.Text = txtValue.Text.TrimEnd(".")
+                End If
+
+                Dim postData As String
+                Dim myCommand = "Record.Modify"
+                Dim parameter As String = ""
+                parameter = "&record_id=" + dgvList.Item(dgvList.Columns("id").Index, dgvList.CurrentRow.Index).Value.ToString
+                parameter = parameter + "&sub_domain=" + Uri.EscapeDataString(txtSub_Domain.Text)
+                parameter = parameter + "&record_type=" + (cmbRecord_Type.SelectedIndex + 1).ToString()
+                parameter = parameter + "&record_line=" + (cmbLine_Type.SelectedIndex + 1).ToString()
+                parameter = parameter + "&mx=" + cmbMX.SelectedIndex.ToString()
+                parameter = parameter + "&ttl=" + txtTTL.Text
+                parameter = parameter + "&value=" + Uri.EscapeDataString(txtValue.Text)
+
+                postData = strData + parameter
+                Dim errCode As String
+                Dim errMessage As String
+                Try
+                    frmMain.SendCommand(postData, myCommand)
+                    errCode = frmMain.checkCode.Split("|").GetValue(0).ToString()
+                    errMessage = frmMain.checkCode.Split("|").GetValue(1).ToString()
+                    If errCode = "1" Then
+                        MsgBox("记录修改成功")
+                        LoadData()
+                    Else
+                        MsgBox(errMessage)
+                    End If
+                Catch ex As Exception
+                    MsgBox("操作失败，请检查网络设置后重试。")
+                End Try
+            End If
+        End SyncLock
     End Sub
 
 End Class

@@ -62,7 +62,7 @@ Module ApiStub
         ctx.Response.OutputStream.Write(bytes, 0, bytes.Length)
     End Sub
 
-    ' The program sends the form fields as they are, not URL-encoded; a missing field reads as Nothing.
+    ' The form fields come percent-encoded; a missing field reads as Nothing.
     Function Form(ByVal body As String) As NameValueCollection
         Dim fields As New NameValueCollection()
         For Each pair As String In body.Split("&"c)

@@ -16,7 +16,8 @@ Public Class Harness
     Implements IDisposable
 
     Public Const Email As String = "user@example.com"
-    Public Const Password As String = "secret"
+    ' With the characters that a form's fields must have encoded.
+    Public Const Password As String = "se&cret+1"
     Const StubUrl As String = "http://127.0.0.1:8054/"
 
     ' Texts of the message boxes that the UI thread's timer answered (with Yes), in order.
@@ -25,13 +26,15 @@ Public Class Harness
     Shared host As Form
 
     Public Sub New()
+        ' As under a debugger: a control touched from a thread other than its window's throws.
+        Control.CheckForIllegalCrossThreadCalls = True
         StartStub()
         Dim ready As New ManualResetEvent(False)
         Dim ui As New Thread(
             Sub()
-                ' The program writes temp.xml to the working directory and reads it back from
-                ' Application.StartupPath, so the tests run there.
-                Directory.SetCurrentDirectory(Application.StartupPath)
+                ' The program keeps config.txt and temp.xml in the working directory; the tests run
+                ' in a folder of their own, apart from the program's, as a user may start it anywhere.
+                Directory.SetCurrentDirectory(Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "ddns-tests")).FullName)
                 host = New Form()
                 Dim handle As IntPtr = host.Handle
                 Dim closer As New Windows.Forms.Timer With {.Interval = 100}
@@ -121,7 +124,8 @@ Public Class Harness
         AddHandler wait.Tick,
             Sub()
                 Dim dialog As frmManger = Application.OpenForms.OfType(Of frmManger)().FirstOrDefault()
-                If dialog Is Nothing OrElse Not dialog.Visible Then Return
+                ' Open once Load has put the domain into the title, after any message that it showed.
+                If dialog Is Nothing OrElse Not dialog.Visible OrElse Not dialog.Text.EndsWith(domain) Then Return
                 wait.Stop()
                 Try
                     body(dialog)
@@ -139,7 +143,7 @@ Public Class Harness
     ' A command sent to the stand-in directly, to set up and read its state.
     Public Shared Function Api(ByVal command As String, Optional ByVal fields As String = "") As XmlDocument
         Dim doc As New XmlDocument()
-        doc.LoadXml(New Net.WebClient().UploadString(StubUrl & "API/" & command, "login_email=" & Email & "&login_password=" & Password & fields))
+        doc.LoadXml(New Net.WebClient().UploadString(StubUrl & "API/" & command, "login_email=" & Email & "&login_password=" & Uri.EscapeDataString(Password) & fields))
         Return doc
     End Function
 

@@ -20,6 +20,11 @@ Public Class MainWindowTests
                 ' Without a password the first automatic update leaves the account alone.
                 Assert.Equal("0.0.0.0", main.lblLastIP.Text)
                 Assert.Equal("尚未登录", main.lblCurState.Text)
+
+                ' A password may hold the "|" that separates the fields.
+                main = Harness.Start(Harness.Email & "|pa|ss|1.2.3.4|True")
+                Assert.Equal("pa|ss", main.txtPassword.Text)
+                Assert.True(main.chkRemberPassword.Checked)
             End Sub)
     End Sub
 
@@ -86,6 +91,11 @@ Public Class MainWindowTests
                 Assert.False(main.btnDel.Enabled)
                 main.ListBox1.SelectedItem = "del.example"
                 Assert.True(main.btnDel.Enabled AndAlso main.btnManger.Enabled)
+                ' Logging in again lists the domains anew, none of them selected.
+                main.btnLogin.PerformClick()
+                Assert.True(Harness.Until(Function() main.btnLogin.Enabled))
+                Assert.False(main.btnDel.Enabled OrElse main.btnManger.Enabled)
+                main.ListBox1.SelectedItem = "del.example"
                 main.btnDel.PerformClick()
                 Assert.Equal({"域名删除成功"}, Harness.Messages)
                 Assert.DoesNotContain("del.example", main.ListBox1.Items.Cast(Of String)())
@@ -209,6 +219,11 @@ Public Class MainWindowTests
                     Assert.True(Harness.Until(Function() main.lblLastIP.Text = "0.0.0.0"))
                     Assert.Equal("尚未登录，请检查网络设置后重试。", main.lblCurState.Text)
                     Assert.Empty(main.ListBox1.Items)
+
+                    ' 登录 while the server can't be reached: no reply is taken for a success.
+                    main.btnLogin.PerformClick()
+                    Assert.True(Harness.Until(Function() main.btnLogin.Enabled))
+                    Assert.Equal("尚未登录", main.lblCurState.Text)
                 End Sub)
         Finally
             Harness.StartStub()

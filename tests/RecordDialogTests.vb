@@ -72,13 +72,13 @@ Public Class RecordDialogTests
         Dim id As String = Open("modify.example",
             Sub(dialog)
                 Harness.ClickRow(dialog, "txt")
-                dialog.txtValue.Text = "changed"
+                dialog.txtValue.Text = "a+b & c=100%"
                 dialog.btnModify.PerformClick()
                 Assert.Equal({"记录修改成功"}, Harness.Messages)
-                Assert.Equal("changed", Row(dialog, "txt").Cells("value").Value)
+                Assert.Equal("a+b & c=100%", Row(dialog, "txt").Cells("value").Value)
             End Sub)
         Dim modified = Harness.Records(id)("txt")
-        Assert.Equal("changed", modified("value").InnerText)
+        Assert.Equal("a+b & c=100%", modified("value").InnerText)
         Assert.Equal("6", modified("type").InnerText)
     End Sub
 
@@ -118,6 +118,7 @@ Public Class RecordDialogTests
                 Assert.True(dialog.cmbMX.Enabled)
                 dialog.cmbRecord_Type.Text = "A"
                 Assert.False(dialog.cmbMX.Enabled)
+                Assert.Equal(0, dialog.cmbMX.SelectedIndex)
 
                 AddHandler dialog.FormClosed, Sub() closed = True
                 dialog.btnReturn.PerformClick()
@@ -142,6 +143,42 @@ Public Class RecordDialogTests
         Dim records = Harness.Records(id)
         Assert.False(records.ContainsKey("new"))
         Assert.True(records.ContainsKey("www"))
+    End Sub
+
+    <Fact>
+    Public Sub ARefusedListShowsTheServersMessageAndAnEmptyGrid()
+        Harness.AddRecord(Harness.AddDomain("refused.example"), "www", 1, "10.0.0.1")
+        Harness.OnUi(
+            Sub()
+                Dim main As frmMain = Harness.LoggedIn()
+                main.txtPassword.Text = "wrong"
+                Harness.InDialog(main, "refused.example",
+                    Sub(dialog) Assert.Equal(0, dialog.dgvList.Rows.Count))
+                Assert.Equal({"登录失败，E-Mail或密码错误", "登录失败，E-Mail或密码错误"}, Harness.Messages)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ADomainWithoutRecordsShowsAnEmptyGrid()
+        Dim id As String = Harness.AddDomain("bare.example")
+        Harness.OnUi(
+            Sub()
+                Harness.InDialog(Harness.LoggedIn(), "bare.example",
+                    Sub(dialog)
+                        Assert.Equal(0, dialog.dgvList.Rows.Count)
+                        Harness.Raise(dialog.dgvList, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                        Assert.False(dialog.btnDel.Enabled OrElse dialog.btnModify.Enabled)
+
+                        ' Deleting the last record empties the grid again.
+                        dialog.txtSub_Domain.Text = "www"
+                        dialog.txtValue.Text = "10.0.0.1"
+                        dialog.btnAdd.PerformClick()
+                        Harness.ClickRow(dialog, "www")
+                        dialog.btnDel.PerformClick()
+                        Assert.Equal(0, dialog.dgvList.Rows.Count)
+                    End Sub)
+            End Sub)
+        Assert.Empty(Harness.Records(id))
     End Sub
 
     <Fact>
