@@ -293,7 +293,7 @@ Public Class frmMain
         resstr = System.Text.Encoding.UTF8.GetString(res)
 
         Dim pagestr() As String
-        pagestr = resstr.Split(Chr(13 + 0))
+        pagestr = resstr.Split(ControlChars.Cr)
         IO.File.WriteAllLines("temp.xml", pagestr)
     End Sub
 

@@ -29,9 +29,9 @@ Public Class frmManger
 #Region "txtTTL设置"
     ' 只能输入数字 
     Private Sub txtTTL_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtTTL.KeyPress
-        ' ChrW(8) is Backspace, let through so digits can still be deleted. Pasted text bypasses
-        ' this filter and is checked in TextChanged.
-        If Char.IsDigit(e.KeyChar) Or e.KeyChar = Microsoft.VisualBasic.ChrW(8) Then
+        ' Backspace is let through so digits can still be deleted. Pasted text bypasses this
+        ' filter and is checked in TextChanged.
+        If Char.IsDigit(e.KeyChar) Or e.KeyChar = ControlChars.Back Then
             e.Handled = False
         Else
             e.Handled = True
