@@ -75,7 +75,7 @@ Module Module1
     End Sub
 
     Public Function GetDomainList(ByVal strLogin_email As String, ByVal strPassword As String) As Data.DataTable
-        Dim dtDomain As New DataTable
+        Dim dtDomain As DataTable
 
         '拼接POST数据
         Dim strData As String = "login_email=" & Uri.EscapeDataString(strLogin_email) & "&login_password=" & Uri.EscapeDataString(strPassword) & "&format=xml"
@@ -98,7 +98,7 @@ Module Module1
     End Function
 
     Public Function GetRecordList(ByVal strLogin_email As String, ByVal strPassword As String, ByVal strDomain_id As String) As DataTable
-        Dim dtRecord As New DataTable
+        Dim dtRecord As DataTable
 
         '拼接POST数据
         Dim strData As String = "login_email=" & Uri.EscapeDataString(strLogin_email) & "&login_password=" & Uri.EscapeDataString(strPassword) & "&format=xml&domain_id=" & strDomain_id
@@ -147,7 +147,7 @@ Module Module1
     Public Function GetAllRecordList(ByVal strLogin_email As String, ByVal strPassword As String, ByVal dtDomain As DataTable) As DataTable
         Dim dtAllRecord As New DataTable
 
-        Dim dtOneRecord As New DataTable
+        Dim dtOneRecord As DataTable
         Dim nullFlag As Boolean = True
 
         Dim dr As DataRow

@@ -30,7 +30,7 @@ Public Class frmMain
         End If
         SyncLock tempLock
 
-            Dim strData, strDataId, strCmd, strCmdId, strDoAdd, strDoAddId, strConfirm, strConfirmId As String
+            Dim strData, strDataId, strCmd, strCmdId, strDoAdd, strConfirm As String
             Dim ErrorMessage, ErrorCode, ErrorMessageId, ErrorCodeId As String
 
             strData = "login_email=" & Uri.EscapeDataString(txtUserName.Text) & "&login_password=" & Uri.EscapeDataString(txtPassword.Text) & "&format=xml&domain=" & Uri.EscapeDataString(txtAddDomain.Text)
@@ -50,8 +50,7 @@ Public Class frmMain
                 Dim doc As New XmlDocument()
                 doc.Load("temp.xml")
 
-                Dim xx As XmlNode = doc.SelectSingleNode("/dnspod/domain/id")
-                domainid = xx.InnerText
+                domainid = doc.SelectSingleNode("/dnspod/domain/id").InnerText
 
                 strDataId = "login_email=" & Uri.EscapeDataString(txtUserName.Text) & "&login_password=" & Uri.EscapeDataString(txtPassword.Text) & "&format=xml&domain_id=" & domainid & "&sub_domain=*&record_type=1&record_line=1&mx=10&ttl=3600&value=" & getIP()
                 strCmdId = "Record.Create"
@@ -98,7 +97,7 @@ Public Class frmMain
 
     Private Sub btnDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDel.Click
         SyncLock tempLock
-            Dim strData, strCmd, strDo As String
+            Dim strData, strCmd As String
             Dim strDelDom As String = ListBox1.SelectedItem.ToString
             Dim ErrorMessage, ErrorCode As String
 
@@ -254,9 +253,8 @@ Public Class frmMain
         Try
             Dim hr As HttpWebResponse = DirectCast(myHttpWebRequest.GetResponse(), HttpWebResponse)
             Dim sr As New IO.StreamReader(hr.GetResponseStream, encoding)
-            Dim s = sr.ReadToEnd
+            b = sr.ReadToEnd
             hr.Close()
-            b = s
         Catch e As WebException
             b = "您的IP地址是：[0.0.0.0]"
         End Try
@@ -324,7 +322,7 @@ Public Class frmMain
 
     Private Sub getDomainList()
 
-        Dim deDomainList, strData, strCmd As String
+        Dim strData, strCmd As String
         strData = "login_email=" & Uri.EscapeDataString(txtUserName.Text) & "&login_password=" & Uri.EscapeDataString(txtPassword.Text) & "&format=xml"
         strCmd = "Domain.List"
         Try
@@ -343,8 +341,7 @@ Public Class frmMain
             strDomainId = ""
             Dim doc As New XmlDocument()
             doc.Load("temp.xml")
-            Dim xx As XmlNodeList = doc.SelectSingleNode("/dnspod/domains").ChildNodes
-            For Each node As XmlNode In xx
+            For Each node As XmlNode In doc.SelectSingleNode("/dnspod/domains").ChildNodes
                 Dim e As XmlElement = CType(node, XmlElement)
                 Dim childnode As XmlNodeList = e.ChildNodes
                 For Each Cnodes As XmlNode In childnode
@@ -387,18 +384,16 @@ Public Class frmMain
     Friend Shared tempLock As New Object
     Dim strDomainId As String = ""
     Dim strRecord As String = ""
-    Dim i As Integer = 0
     Private Sub updateRecordList()
         SyncLock tempLock
             Dim prs As String = ""
             toUi(Sub() lblCurState.Text = "正在登录服务器。。。")
             getDomainList()
             Dim ErrorCode As String = checkCode().Split("|").GetValue(0).ToString
-            Dim ErrorMessage As String = checkCode().Split("|").GetValue(1).ToString
 
             If ErrorCode = "1" Then
 
-                Dim strData, strCmd As String
+                Dim strData As String
                 strData = "login_email=" & Uri.EscapeDataString(txtUserName.Text) & "&login_password=" & Uri.EscapeDataString(txtPassword.Text) & "&format=xml"
 
 
@@ -413,7 +408,7 @@ Public Class frmMain
                         Exit For
                     End If
                     'List记录列表纪录
-                    Dim ErrorRecordCode, ErrorRecordMessage, strListCmd, strListData As String
+                    Dim ErrorRecordCode, strListCmd, strListData As String
                     strListCmd = "Record.List"
                     strListData = strData & "&domain_id=" & str
                     Try
@@ -424,15 +419,13 @@ Public Class frmMain
                     End Try
 
                     ErrorRecordCode = checkCode().Split("|").GetValue(0).ToString
-                    ErrorRecordMessage = checkCode().Split("|").GetValue(1).ToString
                     If ErrorRecordCode = "1" Then
 
                         hasA = False
 
                         Dim doc As New XmlDocument()
                         doc.Load("temp.xml")
-                        Dim xx As XmlNodeList = doc.SelectSingleNode("/dnspod/records").ChildNodes
-                        For Each node As XmlNode In xx
+                        For Each node As XmlNode In doc.SelectSingleNode("/dnspod/records").ChildNodes
                             Dim e As XmlElement = CType(node, XmlElement)
                             Dim childnode As XmlNodeList = e.ChildNodes
 
@@ -522,12 +515,10 @@ Public Class frmMain
 
                 Dim doc As New XmlDocument()
                 doc.Load("temp.xml")
-                Dim xx As XmlNode = doc.DocumentElement
                 Dim xpathEx As String = "descendant::domain[name='" & strName & "']"
-                Dim xRoot As XmlNode = xx.SelectSingleNode(xpathEx)
-                Dim s_id As String = xRoot.FirstChild.InnerText
+                Dim domainNode As XmlNode = doc.DocumentElement.SelectSingleNode(xpathEx)
 
-                Return s_id
+                Return domainNode.FirstChild.InnerText
 
             Else
                 MsgBox(ErrorMessage)
@@ -644,7 +635,7 @@ Public Class frmMain
 
             Dim fs As New FileStream(Application.StartupPath & "\" & "Log.txt", FileMode.Append, FileAccess.Write)
             Dim strWrite As String = Now.ToString & strDo & vbCrLf
-            Dim DataToWrite As Byte() = System.Text.Encoding.Default.GetBytes(strWrite.ToCharArray())
+            Dim DataToWrite As Byte() = System.Text.Encoding.Default.GetBytes(strWrite)
             fs.Write(DataToWrite, 0, DataToWrite.Length)
             fs.Flush()
             fs.Close()

@@ -99,7 +99,6 @@ Public Class frmManger
 
             '绑定数据
             myds = New DataSet
-            myds.Clear()
             ' ReadXml infers one table per repeated element; the record elements become the "record"
             ' table, and their children become the columns used below.
             myds.ReadXml("temp.xml")
@@ -188,11 +187,9 @@ Public Class frmManger
                 Dim xnl As XmlNodeList
                 Dim xe As XmlElement
                 Dim xe1 As XmlElement
-                Dim st1 As String
                 xe = CType(objnode, XmlElement)
                 xnl = xe.ChildNodes
                 '遍历集合
-                st1 = ""
                 For Each objchildnode As XmlNode In xnl
                     xe1 = CType(objchildnode, XmlElement)
                     If xe1.Name = "type" Then
