@@ -9,17 +9,17 @@ Public Class frmMain
     Private Sub btnLogin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLogin.Click
 
         btnLogin.Enabled = False
-        Dim regn As New System.Threading.Thread(New System.Threading.ThreadStart(AddressOf updateRecordList))
-        regn.IsBackground = True
-        regn.Start()
+        Dim worker As New System.Threading.Thread(New System.Threading.ThreadStart(AddressOf updateRecordList))
+        worker.IsBackground = True
+        worker.Start()
 
     End Sub
 
     Private Sub statrun()
 
-        Dim regn As New System.Threading.Thread(New System.Threading.ThreadStart(AddressOf doUpdate))
-        regn.IsBackground = True
-        regn.Start()
+        Dim worker As New System.Threading.Thread(New System.Threading.ThreadStart(AddressOf doUpdate))
+        worker.IsBackground = True
+        worker.Start()
 
     End Sub
 
@@ -178,7 +178,7 @@ Public Class frmMain
 
 
     '--------------窗体加载
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         btnDel.Enabled = False
         btnAdd.Enabled = False
         btnManger.Enabled = False
@@ -263,14 +263,14 @@ Public Class frmMain
     End Function
 
     Private Function getIP() As String
-        Dim ipurl As String = ""
-        ipurl = htmlGetter(ConfigurationManager.AppSettings("PortalUrl") & "yourip.asp", "", "gb2312", False, "")
+        Dim ip As String = ""
+        ip = htmlGetter(ConfigurationManager.AppSettings("PortalUrl") & "yourip.asp", "", "gb2312", False, "")
 
-        ipurl = Regex.Match(ipurl, "您的IP地址是：\[(?<ip>.*)\]").Groups(1).Value
-        If ipurl = "" Then
-            ipurl = "0.0.0.0"
+        ip = Regex.Match(ip, "您的IP地址是：\[(?<ip>.*)\]").Groups(1).Value
+        If ip = "" Then
+            ip = "0.0.0.0"
         End If
-        Return ipurl
+        Return ip
     End Function
 
 
@@ -281,11 +281,11 @@ Public Class frmMain
         Dim client As WebClient = New WebClient()
         client.Headers.Add("Content-Type", "application/x-www-form-urlencoded")
 
-        Dim port() As Byte
-        port = System.Text.Encoding.ASCII.GetBytes(strData)
+        Dim postData() As Byte
+        postData = System.Text.Encoding.ASCII.GetBytes(strData)
 
         Dim res() As Byte
-        res = client.UploadData(ConfigurationManager.AppSettings("APIUrl") & strCmd, "POST", port)
+        res = client.UploadData(ConfigurationManager.AppSettings("APIUrl") & strCmd, "POST", postData)
 
         Dim resstr As String
         resstr = System.Text.Encoding.UTF8.GetString(res)
@@ -386,7 +386,7 @@ Public Class frmMain
     Dim strRecord As String = ""
     Private Sub updateRecordList()
         SyncLock tempLock
-            Dim prs As String = ""
+            Dim suffix As String = ""
             toUi(Sub() lblCurState.Text = "正在登录服务器。。。")
             getDomainList()
             Dim ErrorCode As String = checkCode().Split("|").GetValue(0).ToString
@@ -444,9 +444,9 @@ Public Class frmMain
                                     strRecord = strRecord & "&record_type=" & ce.InnerText
                                     If ce.InnerText = "1" Or ce.InnerText = "3" Then
                                         hasA = True
-                                        prs = ""
+                                        suffix = ""
                                         If ce.InnerText = "3" Then
-                                            prs = "."
+                                            suffix = "."
                                         End If
 
                                     Else
@@ -464,7 +464,7 @@ Public Class frmMain
                                     strRecord = strRecord & "&ttl=" & ce.InnerText
                                 End If
                                 If ce.Name = "value" Then
-                                    strRecord = strRecord & "&value=" & myIP & prs
+                                    strRecord = strRecord & "&value=" & myIP & suffix
                                 End If
 
                             Next
@@ -472,7 +472,7 @@ Public Class frmMain
                             If hasA = True Then
                                 Try
                                     SendCommand(strData & strRecord, "Record.Modify")
-                                Catch exwww As Exception
+                                Catch ex As Exception
                                     toUi(Sub() lblCurState.Text = "尚未登录")
                                     toUi(Sub() btnLogin.Enabled = True)
                                     Exit Sub
@@ -529,20 +529,20 @@ Public Class frmMain
 
     Private Sub doUpdate()
         Do
-            Dim find As String = getIP()
-            If find <> "0.0.0.0" Then
-                If lblLastIP.Text <> find And txtUserName.Text <> "" And txtPassword.Text <> "" Then
-                    toUi(Sub() lblLastIP.Text = find)
+            Dim ip As String = getIP()
+            If ip <> "0.0.0.0" Then
+                If lblLastIP.Text <> ip And txtUserName.Text <> "" And txtPassword.Text <> "" Then
+                    toUi(Sub() lblLastIP.Text = ip)
                     toUi(Sub() btnLogin.Enabled = False)
                     updateRecordList()
                 End If
             Else
                 toUi(Sub() lblCurState.Text = "尚未登录，请检查网络设置后重试。")
-                toUi(Sub() lblLastIP.Text = find)
+                toUi(Sub() lblLastIP.Text = ip)
                 toUi(AddressOf clearList)
             End If
-            Dim au As TimeSpan = New TimeSpan(0, 0, 60)
-            System.Threading.Thread.Sleep(au)
+            Dim interval As TimeSpan = New TimeSpan(0, 0, 60)
+            System.Threading.Thread.Sleep(interval)
         Loop
     End Sub
 
@@ -555,18 +555,18 @@ Public Class frmMain
     End Sub
 
     Private Sub getGg()
-        Dim au As TimeSpan = New TimeSpan(0, 30, 0)
+        Dim interval As TimeSpan = New TimeSpan(0, 30, 0)
         Do
             toUi(Sub() WebBrowser1.Url = New System.Uri(ConfigurationManager.AppSettings("PortalUrl") & "ddns/"))
             toUi(AddressOf WebBrowser1.Update)
-            System.Threading.Thread.Sleep(au)
+            System.Threading.Thread.Sleep(interval)
         Loop
     End Sub
 
     Private Sub start_getGg()
-        Dim regn As New System.Threading.Thread(New System.Threading.ThreadStart(AddressOf getGg))
-        regn.IsBackground = True
-        regn.Start()
+        Dim worker As New System.Threading.Thread(New System.Threading.ThreadStart(AddressOf getGg))
+        worker.IsBackground = True
+        worker.Start()
 
     End Sub
 
@@ -624,8 +624,8 @@ Public Class frmMain
     End Sub
 
     Private Sub btnManger_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnManger.Click
-        Dim showMemuForm As New frmManger
-        showMemuForm.ShowDialog()
+        Dim managerForm As New frmManger
+        managerForm.ShowDialog()
 
     End Sub
 
