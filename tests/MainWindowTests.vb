@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.Reflection
 
-' The main window (frmMain): one test a job in ../shared/JOBS.md, then the rules they rest on.
+' The main window (frmMain), started as the program starts it.
 <Collection("program")>
 Public Class MainWindowTests
 
@@ -175,8 +175,6 @@ Public Class MainWindowTests
                 Assert.True(main.Visible)
             End Sub)
     End Sub
-
-    ' ---- the rules the jobs rest on
 
     <Fact>
     Public Sub WrongPasswordLeavesTheAccountLoggedOut()

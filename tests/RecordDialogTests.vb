@@ -126,8 +126,6 @@ Public Class RecordDialogTests
             End Sub)
     End Sub
 
-    ' ---- the rules the jobs rest on
-
     <Fact>
     Public Sub EmptyBoxesAreRefusedBeforeAnythingIsSent()
         Dim id As String = Open("empty.example",
